@@ -95,14 +95,14 @@ Public Class EditorForm
     Private ReadOnly m_list As New ListBox With {.Dock = DockStyle.Fill}
     Private ReadOnly m_canvas As New Panel With {.Dock = DockStyle.Fill, .BackColor = Color.White}
     Private ReadOnly m_thumb As New Panel With {.Dock = DockStyle.Bottom, .Height = 60, .BorderStyle = BorderStyle.FixedSingle}
-    Private ReadOnly m_tabs As New TabControl With {.Dock = DockStyle.Right, .Width = 330}
+    Private ReadOnly m_tabs As New TabControl With {.Dock = DockStyle.Right, .Width = 400}
     Private ReadOnly m_common() As LMTabCommon = {New LMTabCommon, New LMTabCommon, New LMTabCommon}
     Private ReadOnly m_position As New LMTabPosition
     Private ReadOnly m_grid As New PropertyGrid With {.Dock = DockStyle.Fill}
 
     Public Sub New()
         Text = "PayPal element - host stand-in"
-        Size = New Size(820, 440)
+        Size = New Size(900, 440)
         Dim left As New Panel With {.Dock = DockStyle.Left, .Width = 140}
         Dim duplicate As New Button With {.Text = "Duplicate", .Dock = DockStyle.Bottom}
         Dim language As New ComboBox With {.Dock = DockStyle.Top, .DropDownStyle = ComboBoxStyle.DropDownList}
