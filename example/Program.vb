@@ -111,10 +111,11 @@ Public Class EditorForm
         For Each name As String In {"PayPal", "Options", "Actions", "Roll-over", "Position", "Properties"}
             m_tabs.TabPages.Add(name)
         Next
-        For i As Integer = 0 To 2
-            m_tabs.TabPages(i + 1).Controls.Add(m_common(i))
+        For i As Integer = 0 To 3
+            Dim tab As Control = If(i < 3, m_common(i), m_position)
+            tab.Dock = DockStyle.Fill
+            m_tabs.TabPages(i + 1).Controls.Add(tab)
         Next
-        m_tabs.TabPages(4).Controls.Add(m_position)
         m_tabs.TabPages(5).Controls.Add(m_grid)
         Controls.AddRange({m_canvas, m_tabs, left})
         For Each element As OBJPaypal In Elements
@@ -153,10 +154,6 @@ Public Class EditorForm
         element.SetTabActions(m_common(1))
         element.SetTabRollOver(m_common(2))
         element.SetTabPosition(m_position)
-        For Each tab As Control In m_common
-            tab.Dock = DockStyle.Fill
-        Next
-        m_position.Dock = DockStyle.Fill
         m_grid.SelectedObject = element.GetPropertyClass()
         Redraw()
     End Sub
