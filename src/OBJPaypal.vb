@@ -87,13 +87,14 @@ Public Class OBJPaypal
 
     Public Sub LoadBitmap()
         ' Resource names are the upper-cased language code plus a suffix, such as
-        ' "FR_ImageBuyNow". ResourceManager.GetObject returns Nothing when no such resource
-        ' exists.
+        ' "FR_ImageBuyNow". A language with no images of its own, such as "IT", gets the
+        ' "EN" ones, as its export gets the English buttons.
         Dim slug As String = GetLanguageCode().ToUpper()
+        Dim resslug As String = If(m_ResMan.GetObject(slug & "_ImageBuyNow") Is Nothing, "EN", slug)
 
-        m_bmpViewCart = m_ResMan.GetObject(slug & "_ImageViewCart")
-        m_bmpAddToCart = m_ResMan.GetObject(slug & "_ImageAddToCart")
-        m_bmpBuyNow = m_ResMan.GetObject(slug & "_ImageBuyNow")
+        m_bmpViewCart = m_ResMan.GetObject(resslug & "_ImageViewCart")
+        m_bmpAddToCart = m_ResMan.GetObject(resslug & "_ImageAddToCart")
+        m_bmpBuyNow = m_ResMan.GetObject(resslug & "_ImageBuyNow")
 
         ' Recording the language lets Draw and GetDefaultWH reload the images only when the
         ' page language changes.
@@ -347,7 +348,8 @@ Public Class OBJPaypal
                 fio.WriteString("   <form target='_blank' action='https://www.paypal.com/es/cgi-bin/webscr' method='post'>")
             Case "NL"
                 fio.WriteString("   <form target='_blank' action='https://www.paypal.com/nl/cgi-bin/webscr' method='post'>")
-
+            Case Else
+                fio.WriteString("   <form target='_blank' action='https://www.paypal.com/cgi-bin/webscr' method='post'>")
         End Select
 
 
@@ -381,6 +383,8 @@ Public Class OBJPaypal
                         fio.WriteString("   <input type='image' name='submit' src='https://www.paypal.com/es_ES/i/btn/btn_buynow_LG.gif' alt='PayPal - The safer, easier way to pay online'>")
                     Case "NL"
                         fio.WriteString("   <input type='image' name='submit' src='https://www.paypal.com/en_US/i/btn/btn_buynow_LG.gif' alt='PayPal - The safer, easier way to pay online'>")
+                    Case Else
+                        fio.WriteString("   <input type='image' name='submit' src='https://www.paypal.com/en_US/i/btn/btn_buynow_LG.gif' alt='PayPal - The safer, easier way to pay online'>")
                 End Select
                 fio.WriteString("   <img alt='' width='1' height='1' src='https://www.paypal.com/en_US/i/scr/pixel.gif'>")
             Case ButType.AddToCart
@@ -402,6 +406,8 @@ Public Class OBJPaypal
                         fio.WriteString("   <input type='image' name='submit' src='https://www.paypal.com/es_ES/i/btn/btn_cart_LG.gif' alt='PayPal - The safer, easier way to pay online'>")
                     Case "NL"
                         fio.WriteString("   <input type='image' name='submit' src='https://www.paypal.com/nl_NL/i/btn/btn_cart_LG.gif' alt='PayPal - The safer, easier way to pay online'>")
+                    Case Else
+                        fio.WriteString("   <input type='image' name='submit' src='https://www.paypal.com/en_US/i/btn/btn_cart_LG.gif' alt='PayPal - The safer, easier way to pay online'>")
 
                 End Select
                 fio.WriteString("   <img alt='' width='1' height='1' src='https://www.paypal.com/en_US/i/scr/pixel.gif'>")
@@ -423,6 +429,8 @@ Public Class OBJPaypal
                         fio.WriteString("   <input type='image' name='submit' src='https://www.paypal.com/es_ES/i/btn/btn_viewcart_LG.gif' alt='PayPal - The safer, easier way to pay online'>")
                     Case "NL"
                         fio.WriteString("   <input type='image' name='submit' src='https://www.paypal.com/nl_NL/i/btn/btn_viewcart_LG.gif' alt='PayPal - The safer, easier way to pay online'>")
+                    Case Else
+                        fio.WriteString("   <input type='image' name='submit' src='https://www.paypal.com/en_US/i/btn/btn_viewcart_LG.gif' alt='PayPal - The safer, easier way to pay online'>")
 
 
                 End Select

@@ -116,6 +116,9 @@ Public Class ElementTests
         Drawn(Sub(g) element.Draw(g, 0, 0, 50, 20), 60, 30)
         Assert.Equal("DE", element.m_currentlang)
         Assert.NotSame(french, element.m_bmpBuyNow)
+        CType(m_kernel.Objects("page"), CLMPage).WebResLang = "it"
+        Drawn(Sub(g) element.Draw(g, 0, 0, 50, 20), 60, 30)
+        Assert.Equal("IT", element.m_currentlang)
     End Sub
 
     <Fact>
@@ -177,6 +180,7 @@ Public Class ElementTests
     <InlineData("de", "paypal.com/de/cgi-bin", "de_DE/i/btn/btn_buynow", "de_DE/i/btn/btn_cart", "de_DE/i/btn/btn_viewcart")>
     <InlineData("es", "paypal.com/es/cgi-bin", "es_ES/i/btn/btn_buynow", "es_ES/i/btn/btn_cart", "es_ES/i/btn/btn_viewcart")>
     <InlineData("nl", "paypal.com/nl/cgi-bin", "en_US/i/btn/btn_buynow", "nl_NL/i/btn/btn_cart", "nl_NL/i/btn/btn_viewcart")>
+    <InlineData("it", "paypal.com/cgi-bin", "en_US/i/btn/btn_buynow", "en_US/i/btn/btn_cart", "en_US/i/btn/btn_viewcart")>
     Public Sub Export_WritesTheFormOfThePageLanguage(ByVal lang As String, ByVal action As String, ByVal ParamArray images() As String)
         Dim element As OBJPaypal = NewElement(pageLang:=lang)
         For Each type As Integer In {0, 1, 2}
