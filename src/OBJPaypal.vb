@@ -64,7 +64,7 @@ Public Class OBJPaypal
             m_privateobjectwrp.margin_top = 3
             m_privateobjectwrp.margin_bottom = 3
             m_privateobjectwrp.margin_left = 0
-            m_privateobjectwrp.margin_left = 0
+            m_privateobjectwrp.margin_right = 0
         End If
     End Sub
 
@@ -170,6 +170,9 @@ Public Class OBJPaypal
             m_currency = -1
 
             fio.LoadStringW(m_email)
+            If m_email = "NULL" Then
+                m_email = ""
+            End If
             ' The position after the e-mail is kept so that, when the next string is the
             ' closing "}" of the "Paypal {" block, the reader can rewind and leave that brace
             ' for the caller. Such blocks carry no product name or price.
@@ -184,10 +187,6 @@ Public Class OBJPaypal
                 Return True
             End If
             fio.LoadStringW(m_productprice)
-
-            If m_email = "NULL" Then
-                m_email = ""
-            End If
 
             If m_productname = "NULL" Then
                 m_productname = ""

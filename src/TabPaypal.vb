@@ -70,20 +70,20 @@ Public Class TabPaypal
 
     'Insert the given price condition in terms of the double data type value
     Private Sub filterPriceString(ByRef priceString As String)
-        ' Keeps digits and only the first dot, dropping everything else; "€1,5.0.9" becomes
-        ' "15.09".
+        ' Keeps digits, only the first dot and two digits after it, dropping everything else and
+        ' a trailing dot; "€1,5.0.9" becomes "15.09" and "1.999" becomes "1.99".
         Dim filteredString As String = ""
         Dim test As Integer = -1
         Dim dotAlreadyExists As Boolean = False
         For Each c As Char In priceString.ToCharArray
             If Integer.TryParse(c, test) Then
-                filteredString &= c
+                If Not dotAlreadyExists OrElse filteredString.Length - filteredString.IndexOf(".") <= 2 Then filteredString &= c
             ElseIf c = "." AndAlso Not dotAlreadyExists Then
                 filteredString &= c
                 dotAlreadyExists = True
             End If
         Next
-        priceString = filteredString
+        priceString = filteredString.TrimEnd("."c)
     End Sub
 
     Private Sub FillPaypalTab()

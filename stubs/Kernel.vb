@@ -37,7 +37,7 @@ Namespace LMHypKernelWrp11
         Private ReadOnly m_kernel As CLMKernel
         Public objectname As String
         Public dllname As String
-        Public W, H, IsFullWidth, isButton, floating, margin_top, margin_bottom, margin_left As Integer
+        Public W, H, IsFullWidth, isButton, floating, margin_top, margin_bottom, margin_left, margin_right As Integer
         Public IsCanBeParent As Boolean = True
 
         Public Sub New(ByVal kernel As CLMKernel, ByVal objectname As String, ByVal dllname As String)
