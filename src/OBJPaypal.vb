@@ -17,7 +17,7 @@ Public Class OBJPaypal
 
     Public m_vbh As New VBHelpers
     Private m_kernel As CLMKernel
-    Public m_netcomclass As PaypalPropertyClass
+    Public m_propertyclass As PaypalPropertyClass
     Public m_currentlang As String = ""
     Public m_buttype As Integer = 0
     Public m_email As String = ""
@@ -52,7 +52,7 @@ Public Class OBJPaypal
         m_kernel = Nothing
         ' GetKernel fills m_kernel by reference; GetLanguageCode and UpdateSize need it.
         objet.GetKernel(m_kernel)
-        m_netcomclass = New PaypalPropertyClass(m_privateobjectwrp, Me)
+        m_propertyclass = New PaypalPropertyClass(m_privateobjectwrp, Me)
 
         SupportsApparition = True
 
@@ -89,16 +89,16 @@ Public Class OBJPaypal
         ' Resource names are the upper-cased language code plus a suffix, such as
         ' "FR_ImageBuyNow". A language with no images of its own, such as "IT", gets the
         ' "EN" ones, as its export gets the English buttons.
-        Dim slug As String = GetLanguageCode().ToUpper()
-        Dim resslug As String = If(m_ResMan.GetObject(slug & "_ImageBuyNow") Is Nothing, "EN", slug)
+        Dim strlang As String = GetLanguageCode().ToUpper()
+        Dim reslang As String = If(m_ResMan.GetObject(strlang & "_ImageBuyNow") Is Nothing, "EN", strlang)
 
-        m_bmpViewCart = m_ResMan.GetObject(resslug & "_ImageViewCart")
-        m_bmpAddToCart = m_ResMan.GetObject(resslug & "_ImageAddToCart")
-        m_bmpBuyNow = m_ResMan.GetObject(resslug & "_ImageBuyNow")
+        m_bmpViewCart = m_ResMan.GetObject(reslang & "_ImageViewCart")
+        m_bmpAddToCart = m_ResMan.GetObject(reslang & "_ImageAddToCart")
+        m_bmpBuyNow = m_ResMan.GetObject(reslang & "_ImageBuyNow")
 
         ' Recording the language lets Draw and GetDefaultWH reload the images only when the
         ' page language changes.
-        m_currentlang = slug
+        m_currentlang = strlang
         UpdateSize()
     End Sub
 
@@ -324,14 +324,14 @@ Public Class OBJPaypal
         ByVal strFrameStart As String, ByVal strFrameEnd As String, _
         ByVal alt As String, ByVal userid As String, ByRef tab As Integer) As Boolean
 
-        Dim extauth As String = ""
+        Dim alignattr As String = ""
         ' Centering in the exported div matches the centred drawing used in the editor for
         ' full-width mobile buttons.
         If CoreCtx.IsMobile And m_objectwrp.IsFullWidth = 1 Then
-            extauth = " align='center'"
+            alignattr = " align='center'"
         End If
 
-        fio.WriteString("<div id='" & userid & "' " & extauth & ">")
+        fio.WriteString("<div id='" & userid & "' " & alignattr & ">")
 
         Dim strlang As String = GetLanguageCode().ToUpper()
 
@@ -356,14 +356,14 @@ Public Class OBJPaypal
         fio.WriteString("   <input type='hidden' name='charset' value='utf-8'>")
         ' Attribute values are written in single quotes, so apostrophes in the product name
         ' are turned into entities to keep the value from ending early.
-        Dim tmp As String = m_productname.Replace("'", "&apos;")
+        Dim itemname As String = m_productname.Replace("'", "&apos;")
 
         Select Case m_buttype
             Case ButType.BuyNow
                 fio.WriteString("   <input type='hidden' name='cmd' value='_xclick'>")
                 fio.WriteString("   <input type='hidden' name='display' value='1'>")
                 fio.WriteString("   <input type='hidden' name='lc' value=" & strlang & ">")
-                fio.WriteString("   <input type='hidden' name='item_name' value='" & tmp & "'>")
+                fio.WriteString("   <input type='hidden' name='item_name' value='" & itemname & "'>")
                 fio.WriteString("   <input type='hidden' name='amount' value='" & m_productprice & "'>")
                 fio.WriteString("   <input type='hidden' name='currency_code' value='" & m_currencystr & "'>")
                 ' The quantity flag is only written for Buy Now. Add To Cart and View Cart
@@ -390,7 +390,7 @@ Public Class OBJPaypal
                 fio.WriteString("   <input type='hidden' name='cmd' value='_cart'>")
                 fio.WriteString("   <input type='hidden' name='add' value='1'>")
                 fio.WriteString("   <input type='hidden' name='lc' value=" & strlang & ">")
-                fio.WriteString("   <input type='hidden' name='item_name' value='" & tmp & "'>")
+                fio.WriteString("   <input type='hidden' name='item_name' value='" & itemname & "'>")
                 fio.WriteString("   <input type='hidden' name='amount' value='" & m_productprice & "'>")
                 fio.WriteString("   <input type='hidden' name='currency_code' value='" & m_currencystr & "'>")
 
@@ -458,7 +458,7 @@ Public Class OBJPaypal
     End Function
 
     Public Overrides Function GetPropertyClass() As Object
-        Return m_netcomclass
+        Return m_propertyclass
     End Function
 
     'on peut modifier cette fonction pour autoriser des anchor
@@ -473,17 +473,17 @@ Public Class OBJPaypal
     End Sub
 
     Public Overrides Sub CopyFrom(ByVal obj As CLMManageObject)
-        Dim object1 As OBJPaypal
+        Dim source As OBJPaypal
         ' obj must be an OBJPaypal, or this conversion throws. Bitmaps and m_currentlang are
         ' not copied, so the copy loads its images on first Draw or GetDefaultWH.
-        object1 = obj
-        m_buttype = object1.m_buttype
-        m_email = object1.m_email
-        m_productname = object1.m_productname
-        m_productprice = object1.m_productprice
-        m_morethanone = object1.m_morethanone
-        m_currency = object1.m_currency
-        m_currencystr = object1.m_currencystr
+        source = obj
+        m_buttype = source.m_buttype
+        m_email = source.m_email
+        m_productname = source.m_productname
+        m_productprice = source.m_productprice
+        m_morethanone = source.m_morethanone
+        m_currency = source.m_currency
+        m_currencystr = source.m_currencystr
     End Sub
 
     Public Overrides Sub GetDefaultWH(ByRef w As Integer, ByRef h As Integer)

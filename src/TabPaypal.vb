@@ -7,7 +7,7 @@ Public Class TabPaypal
 
     Public m_kernel As LMHypKernelWrp11.CLMKernel
     Public lang As String
-    Public slang As String
+    Public country As String
 
     Dim m_blnInitDone As Boolean = False
 
@@ -15,16 +15,16 @@ Public Class TabPaypal
 
     Public Sub New(ByVal objmanage As OBJPaypal, ByVal obj As LMHypKernelWrp11.CLMObject)
         Dim strLanguage As String
-        Dim strCountry() As String
+        Dim strParts() As String
 
         m_paypal = objmanage
         m_objwrp = obj
         m_objwrp.GetKernel(m_kernel)
         m_kernel.GetAppliactionLanguage(strLanguage)
-        ' Expects a tag with a hyphen such as "en-US", giving lang "en" and slang "US".
-        strCountry = strLanguage.Split("-"c)
-        lang = strCountry(0)
-        slang = strCountry(1)
+        ' Expects a tag with a hyphen such as "en-US", giving lang "en" and country "US".
+        strParts = strLanguage.Split("-"c)
+        lang = strParts(0)
+        country = strParts(1)
 
         ' this call is required by the Windows Form Designer.
         InitializeComponent()
@@ -73,10 +73,10 @@ Public Class TabPaypal
         ' Keeps digits, only the first dot and two digits after it, dropping everything else and
         ' a trailing dot; "€1,5.0.9" becomes "15.09" and "1.999" becomes "1.99".
         Dim filteredString As String = ""
-        Dim test As Integer = -1
+        Dim digit As Integer = -1
         Dim dotAlreadyExists As Boolean = False
         For Each c As Char In priceString.ToCharArray
-            If Integer.TryParse(c, test) Then
+            If Integer.TryParse(c, digit) Then
                 If Not dotAlreadyExists OrElse filteredString.Length - filteredString.IndexOf(".") <= 2 Then filteredString &= c
             ElseIf c = "." AndAlso Not dotAlreadyExists Then
                 filteredString &= c
