@@ -108,13 +108,10 @@ Public Class OBJPaypal
         ' bufbmp stays Nothing and reading its size throws.
         Select Case m_buttype
             Case ButType.BuyNow
-                m_buttype = ButType.BuyNow
                 bufbmp = m_bmpBuyNow
             Case ButType.AddToCart
-                m_buttype = ButType.AddToCart
                 bufbmp = m_bmpAddToCart
             Case ButType.ViewCart
-                m_buttype = ButType.ViewCart
                 bufbmp = m_bmpViewCart
         End Select
         ' On mobile, full-width and button elements take their width from the layout, so only
@@ -215,7 +212,7 @@ Public Class OBJPaypal
         ' CInt(True) is -1 in VB, so negating it writes 1 for True and 0 for False. For
         ' example, a View Cart button in USD with quantity allowed saves as "2 -1 1 USD". The
         ' currency text must contain no space, because Load splits on spaces.
-        s1 = CStr(CInt(m_buttype)) & " " & CStr(CInt(m_currency)) & " " & CStr(-CInt(m_morethanone)) & " " & m_currencystr
+        s1 = CStr(m_buttype) & " " & CStr(m_currency) & " " & CStr(-CInt(m_morethanone)) & " " & m_currencystr
         fio.WriteString(s1)
         s1 = m_email
         ' Empty values are written as "NULL" and Load maps "NULL" back to empty. A value that
